@@ -38,4 +38,36 @@ Partial Public Class WordTemplateEditor
             Threading.ThreadPool.QueueUserWorkItem(AddressOf EditSingleDocument, New String() {DocumentPath, arguments.TemplatePath})
         Next
     End Sub
+    Private Sub EditSingleDocument(documentandtemplate As Object)
+        Dim Paths As String() = CType(documentandtemplate, String())
+        Dim DocumentPath As String = Paths(0)
+        Dim TemplatePath As String = Paths(1)
+        RaiseEvent OpeningDocument(Me, New DocumentEditEventArgs(DocumentPath, String.Empty))
+        Dim Information As String
+        Dim WordApp As Object = Nothing
+        Try
+            WordApp = CreateObject("Word.Application")
+            Dim Document As Object = WordApp.Documents.Open(DocumentPath)
+            ' An empty template path attaches Normal, which removes the template.
+            Document.AttachedTemplate = TemplatePath
+            Document.Save()
+            Document.Close()
+            If TemplatePath = String.Empty Then
+                Information = "Template removed"
+            Else
+                Information = "Template set to " & TemplatePath
+            End If
+        Catch ex As Exception
+            Information = "Error: " & ex.Message
+        Finally
+            If WordApp IsNot Nothing Then WordApp.Quit()
+        End Try
+        RaiseEvent ClosingDocument(Me, New DocumentEditEventArgs(DocumentPath, Information))
+        Dim AllDone As Boolean
+        SyncLock CounterLock
+            CompletedDocuments += 1
+            AllDone = (CompletedDocuments = TotalDocuments)
+        End SyncLock
+        If AllDone Then RaiseEvent ProcessingComplete(Me, EventArgs.Empty)
+    End Sub
 End Class
