@@ -24,7 +24,7 @@ Public Class WordTemplateEditorTests
         Directory.Delete(Folder, True)
     End Sub
 
-    ' An Open XML Word document with an empty settings part, saved under the given name.
+    ' An Open XML Word document with a settings part and no template, saved under the given name.
     Private Function MakeDocument(Name As String) As String
         Dim DocumentPath As String = Path.Combine(Folder, Name)
         Using Zip As ZipArchive = ZipFile.Open(DocumentPath, ZipArchiveMode.Create)
