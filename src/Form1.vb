@@ -139,7 +139,7 @@ Public Class Form1
             'Re-enable the controls now that we have finished processing everything
             startBtn.Enabled = True
             browsebtn.Enabled = True
-            editbrowsebtn.Enabled = True
+            editbrowsebtn.Enabled = EditRadio.Checked
             CopyLogBtn.Enabled = True
 
             'Display a message indicating that we've finished processing
