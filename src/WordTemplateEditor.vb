@@ -1,4 +1,4 @@
-Partial Public Class WordTemplateEditor
+Public Class WordTemplateEditor
     Public Event OpeningDocument As EventHandler(Of DocumentEditEventArgs)
     Public Event ClosingDocument As EventHandler(Of DocumentEditEventArgs)
     Public Event ProcessingComplete As EventHandler
